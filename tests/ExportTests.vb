@@ -1,0 +1,57 @@
+Imports System.IO
+Imports NPOI.HSSF.UserModel
+Imports NPOI.SS.UserModel
+Imports NPOI.XSSF.UserModel
+
+Public Class ExportTests
+    Implements IDisposable
+
+    Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+
+    Public Sub New()
+        Directory.CreateDirectory(Path.Combine(mFolder, "sub"))
+        File.WriteAllText(Path.Combine(mFolder, "top.txt"), "top")
+        File.WriteAllBytes(Path.Combine(mFolder, "sub", "nested.bin"), New Byte(2499) {})
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(mFolder, True)
+    End Sub
+
+    Private Function Export(buttonName As String, fileName As String, Optional onlyThisFolder As Boolean = False, Optional fileSize As Boolean = True) As ISheet
+        Dim target = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & fileName)
+        Using form = ShowWithFolder(mFolder)
+            ClickAnswering(form, "btn_browse", Press("OK"))
+            CType(form.Controls("cb_onlythisfolder"), CheckBox).Checked = onlyThisFolder
+            CType(form.Controls("cb_filesize"), CheckBox).Checked = fileSize
+            ClickAnswering(form, buttonName, SaveAs(target), Press("OK"))
+        End Using
+        Using stream = File.OpenRead(target)
+            Dim workbook As IWorkbook = If(fileName.EndsWith(".xlsx"), New XSSFWorkbook(stream), CType(New HSSFWorkbook(stream), IWorkbook))
+            File.Delete(target)
+            Return workbook.GetSheetAt(0)
+        End Using
+    End Function
+
+    Private Shared Function Values(row As IRow) As String()
+        Return row.Cells.Select(Function(c) c.StringCellValue).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub SaveXlsListsNestedFilesFirstWithSizesUnderABoldHeader()
+        Dim sheet = Export("btn_save", "list.xls")
+        Assert.Equal({"File Name", "Path", "File Size (kb)"}, Values(sheet.GetRow(0)))
+        Assert.True(sheet.GetRow(0).Cells.All(Function(c) c.CellStyle.GetFont(sheet.Workbook).IsBold))
+        Assert.Equal({"nested.bin", Path.Combine(mFolder, "sub", "nested.bin"), "2.5"}, Values(sheet.GetRow(1)))
+        Assert.Equal({"top.txt", Path.Combine(mFolder, "top.txt"), "0.003"}, Values(sheet.GetRow(2)))
+        Assert.Equal(2, sheet.LastRowNum)
+    End Sub
+
+    <Fact>
+    Public Sub SaveXlsxWithOnlyThisFolderAndNoSizeListsTwoColumns()
+        Dim sheet = Export("btn_savexlsx", "list.xlsx", onlyThisFolder:=True, fileSize:=False)
+        Assert.Equal({"File Name", "Path"}, Values(sheet.GetRow(0)))
+        Assert.Equal({"top.txt", Path.Combine(mFolder, "top.txt")}, Values(sheet.GetRow(1)))
+        Assert.Equal(1, sheet.LastRowNum)
+    End Sub
+End Class

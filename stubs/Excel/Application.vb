@@ -116,32 +116,22 @@ Public Class Range
         End Set
     End Property
 
-    Public ReadOnly Property EntireRow As EntireRow
+    Public ReadOnly Property EntireRow As Range
         Get
-            Return New EntireRow(mSheet, mRow)
+            Return New Range(mSheet, mRow, 0)
+        End Get
+    End Property
+
+    ''' <summary>The font of the range's row: ExportToExcel reaches it only through EntireRow.</summary>
+    Public ReadOnly Property Font As Font
+        Get
+            Return New Font(mSheet, mRow)
         End Get
     End Property
 
     Public ReadOnly Property Worksheet As Worksheet
         Get
             Return mSheet
-        End Get
-    End Property
-End Class
-
-Public Class EntireRow
-
-    Private ReadOnly mSheet As Worksheet
-    Private ReadOnly mRow As Integer
-
-    Friend Sub New(sheet As Worksheet, row As Integer)
-        mSheet = sheet
-        mRow = row
-    End Sub
-
-    Public ReadOnly Property Font As Font
-        Get
-            Return New Font(mSheet, mRow)
         End Get
     End Property
 End Class

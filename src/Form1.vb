@@ -251,7 +251,8 @@ Public Class Form1
                 Dim objpath As String = strPath
 
                 If filetype = "XLS" Then
-                    .ActiveCell.Worksheet.SaveAs(objpath)
+                    '56 - xlExcel8 (97-2003 .xls); with no format, newer versions write their default, 51
+                    .ActiveCell.Worksheet.SaveAs(objpath, fileformat:=56)
                 End If
 
                 If filetype = "XLSX" Then

@@ -73,9 +73,10 @@ Public Class Worksheet
         mApplication.ActiveSheet = Me
     End Sub
 
-    ''' <summary>Writes the whole workbook: .xlsx for FileFormat 51 (xlOpenXMLWorkbook), else .xls.</summary>
-    Public Sub SaveAs(Filename As String, Optional FileFormat As Integer = 0)
-        Dim workbook As IWorkbook = If(FileFormat = 51, New XSSFWorkbook(), CType(New HSSFWorkbook(), IWorkbook))
+    ''' <summary>Writes the whole workbook: .xls for FileFormat 56 (xlExcel8), else .xlsx, as with
+    ''' 51 (xlOpenXMLWorkbook), which is also Excel's default when no FileFormat is given.</summary>
+    Public Sub SaveAs(Filename As String, Optional FileFormat As Integer = 51)
+        Dim workbook As IWorkbook = If(FileFormat = 56, New HSSFWorkbook(), CType(New XSSFWorkbook(), IWorkbook))
         Dim boldStyle = workbook.CreateCellStyle()
         Dim boldFont = workbook.CreateFont()
         boldFont.IsBold = True

@@ -203,7 +203,12 @@ Public Class Form1
         Dim xlApp As Object
         ' Late binding through CreateObject means no interop reference is needed, but every member
         ' on xlApp is resolved only at run time.
-        xlApp = CreateObject("Excel.Application")
+        ' CreateObject throws, rather than returning Nothing, when Excel is not installed.
+        Try
+            xlApp = CreateObject("Excel.Application")
+        Catch ex As Exception
+            xlApp = Nothing
+        End Try
 
 
         If xlApp Is Nothing Then

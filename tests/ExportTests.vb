@@ -54,4 +54,20 @@ Public Class ExportTests
         Assert.Equal({"top.txt", Path.Combine(mFolder, "top.txt")}, Values(sheet.GetRow(1)))
         Assert.Equal(1, sheet.LastRowNum)
     End Sub
+
+    <Fact>
+    Public Sub SaveWithoutExcelSaysSoAndWritesNothing()
+        Dim excel = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Excel.dll")
+        Dim target = Path.Combine(mFolder, "list.xls")
+        File.Move(excel, excel & ".off")
+        Try
+            Using form = ShowWithFolder(mFolder)
+                ClickAnswering(form, "btn_browse", Press("OK"))
+                ClickAnswering(form, "btn_save", SaveAs(target), Press("OK"))
+            End Using
+        Finally
+            File.Move(excel & ".off", excel)
+        End Try
+        Assert.False(File.Exists(target))
+    End Sub
 End Class

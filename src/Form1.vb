@@ -203,6 +203,8 @@ Public Class Form1
         Dim xlApp As Object
         ' Late binding through CreateObject means no interop reference is needed, but every member
         ' on xlApp is resolved only at run time.
+        ' Excel processes that are already running are the user's own and are left alone below.
+        Dim pBefore As Integer() = System.Diagnostics.Process.GetProcessesByName("EXCEL").Select(Function(x) x.Id).ToArray()
         ' CreateObject throws, rather than returning Nothing, when Excel is not installed.
         Try
             xlApp = CreateObject("Excel.Application")
@@ -290,14 +292,14 @@ Public Class Form1
         Dim p As Process()
 
 
-        ' This ends every process named EXCEL, not only the one created above, and it runs even
-        ' after the Try has shown an error.
+        ' This ends the processes named EXCEL that were not running before CreateObject, so the one
+        ' created above, and it runs even after the Try has shown an error.
         p = System.Diagnostics.Process.GetProcessesByName("EXCEL")
 
 
         For Each K As Process In p
 
-            K.Kill()
+            If Array.IndexOf(pBefore, K.Id) = -1 Then K.Kill()
 
         Next
 

@@ -70,4 +70,15 @@ Public Class ExportTests
         End Try
         Assert.False(File.Exists(target))
     End Sub
+
+    <Fact>
+    Public Sub SaveLeavesAnExcelTheUserHasOpenRunning()
+        Dim excel = Path.Combine(mFolder, "EXCEL")
+        File.Copy("/bin/sleep", excel)
+        Using running = Process.Start(excel, "60")
+            Export("btn_savexlsx", "list.xlsx")
+            Assert.False(running.HasExited)
+            running.Kill()
+        End Using
+    End Sub
 End Class

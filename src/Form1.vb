@@ -172,7 +172,11 @@ Public Class Form1
 
             If cb_onlythisfolder.Checked = False Then
 
-                DirectoryInfoAttributes(di)
+                ' A subfolder the user may not open, such as one at a drive root, is left out.
+                Try
+                    DirectoryInfoAttributes(di)
+                Catch ex As UnauthorizedAccessException
+                End Try
 
             End If
 

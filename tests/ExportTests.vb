@@ -81,4 +81,21 @@ Public Class ExportTests
             running.Kill()
         End Using
     End Sub
+
+    Private Declare Function setfsuid Lib "libc" (fsuid As Integer) As Integer
+    Private Declare Function chmod Lib "libc" (path As String, mode As Integer) As Integer
+
+    <Fact>
+    Public Sub SaveSkipsASubfolderTheUserMayNotOpen()
+        Dim locked = Path.Combine(mFolder, "locked")
+        Directory.CreateDirectory(locked)
+        chmod(locked, 0)
+        ' This thread's file access is then that of a user who is not root (nobody).
+        Dim fsuid = setfsuid(65534)
+        Try
+            Assert.Equal(2, Export("btn_save", "list.xls").LastRowNum)
+        Finally
+            setfsuid(fsuid)
+        End Try
+    End Sub
 End Class

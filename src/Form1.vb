@@ -259,11 +259,9 @@ Public Class Form1
                     iCol += 1
                 Next
 
-                Dim objpath As String = strPath
-
                 If filetype = "XLS" Then
                     '56 - xlExcel8 (97-2003 .xls); with no format, newer versions write their default, 51
-                    .ActiveCell.Worksheet.SaveAs(objpath, fileformat:=56)
+                    .ActiveCell.Worksheet.SaveAs(strPath, fileformat:=56)
                 End If
 
                 If filetype = "XLSX" Then
@@ -271,7 +269,7 @@ Public Class Form1
                     'http://support.microsoft.com/kb/306022
                     '51 - xlOpenXMLWorkbook (without macro's in 2007-2013, xlWorkbookNormal does previous versions)
                     '52 - xlOpenXMLWorkbookMacroEnabled (with or without macro's in 2007-2013, xlWorkbookNormal does previous versions)
-                    .ActiveCell.Worksheet.SaveAs(objpath, fileformat:=51)
+                    .ActiveCell.Worksheet.SaveAs(strPath, fileformat:=51)
 
                 End If
 
